@@ -105,7 +105,7 @@ Partial Class EditarCustomKeywords
         Me.lbCustomKeywords.CustomTemplate = "TemporarioListBox"
         Me.lbCustomKeywords.Location = New System.Drawing.Point(139, 266)
         Me.lbCustomKeywords.Name = "lbCustomKeywords"
-        Me.lbCustomKeywords.SelectionMode = Gizmox.WebGUI.Forms.SelectionMode.None
+        Me.lbCustomKeywords.SelectionMode = Gizmox.WebGUI.Forms.SelectionMode.MultiExtended
         Me.lbCustomKeywords.Size = New System.Drawing.Size(222, 95)
         Me.lbCustomKeywords.TabIndex = 6
         '

@@ -156,7 +156,7 @@ Public Class EditarCustomKeywords
 
         ' The manual in memory and listeners are updated only after the save succeeds. On failure
         ' _manual keeps its old keywords.
-        If CustomKeyword.SaveAllKeywords(kw) Then
+        If CustomKeyword.SaveAllKeywords({kw}) Then
             _manual.CustomKeywords = New Keywords(l)
             RaiseEvent GravouKeywords(_manual)
             Return True
