@@ -108,8 +108,8 @@ Partial Public Class GerirCustomKeywords
             listaKeywords.AddRange(TextoFiltro.Split({" "}, StringSplitOptions.RemoveEmptyEntries).ToList)
 
             lManuais = VM.DaListaManuais(listaKeywords)
-        ElseIf Me.txtFiltro.Text.Trim.Length = 0 Then
-            ' An empty filter passes an empty keyword list and brings the watermark back.
+        ElseIf Me.txtFiltro.IsShowingWaterMark OrElse Me.txtFiltro.Text.Trim.Length = 0 Then
+            ' An empty filter, or the hint, passes an empty keyword list and brings the watermark back.
             lManuais = VM.DaListaManuais(New List(Of String))
             Me.txtFiltro.ShowMessage()
         End If

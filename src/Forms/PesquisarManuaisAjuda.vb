@@ -216,7 +216,7 @@ Public Class PesquisarManuaisAjuda
 
             ' Filtragem da lista de parametros
             lManuais = VM.DaListaManuais(filtroCampos)
-        ElseIf txtFiltro.Text.Trim().Length = 0 Then '<-- apagou TODOS os chars da pesquisa
+        ElseIf txtFiltro.IsShowingWaterMark OrElse txtFiltro.Text.Trim().Length = 0 Then '<-- apagou TODOS os chars da pesquisa
             ' Caso o filtro seja apenas limpo, 
             '  -- deve apresentar TODOS os manuais iniciais 
             '  -- assinala visualmente a área de filtragem, sem pesquisa = vazio
