@@ -58,8 +58,9 @@ Public Module User
         Return CType(control.Controls.Find(name, True).Single(), T)
     End Function
 
-    ''' <summary>Clicks the box (it gets the focus), types the text and, if asked, presses Enter.</summary>
+    ''' <summary>Clicks into the box from elsewhere, types the text and, if asked, presses Enter.</summary>
     Public Sub Type(box As TextBox, text As String, Optional enter As Boolean = False)
+        box.Parent.SelectNextControl(box, True, True, True, True)
         box.Focus()
         Application.DoEvents()
         box.Text = text
