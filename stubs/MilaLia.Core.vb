@@ -45,7 +45,6 @@ Namespace MilaLia.Core.[Shared]
         <Description("vencimentos")> Vencimentos = 2
         <Description("faturacao")> Faturacao = 3
         <Description("stocks")> Stocks = 4
-        <Description("portal")> Portal = 5
     End Enum
 End Namespace
 
