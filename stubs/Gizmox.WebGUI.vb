@@ -317,7 +317,11 @@ Namespace Gizmox.WebGUI.Forms
             MyBase.OnCellValueChanged(New DataGridViewCellEventArgs(e.ColumnIndex, e.RowIndex))
         End Sub
 
+        ' A tick box is never edited: an edit would keep its own value and write it back over the
+        ' click's when it ends.
         Protected Overrides Sub OnCellBeginEdit(e As WF.DataGridViewCellCancelEventArgs)
+            e.Cancel = TypeOf Rows(e.RowIndex).Cells(e.ColumnIndex) Is WF.DataGridViewCheckBoxCell
+            If e.Cancel Then Return
             Dim args As New DataGridViewCellCancelEventArgs(e.ColumnIndex, e.RowIndex)
             MyBase.OnCellBeginEdit(args)
             e.Cancel = args.Cancel

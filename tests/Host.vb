@@ -71,9 +71,16 @@ Public Module User
         Dim bounds = grid.GetCellDisplayRectangle(column, row, False)
         Dim args As New MouseEventArgs(MouseButtons.Left, 1, bounds.X + bounds.Width \ 2, bounds.Y + bounds.Height \ 2, 0)
         Cursor.Position = grid.PointToScreen(args.Location)
+        grid.Focus()
         For Each method In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
             GetType(Control).GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {args})
         Next
+    End Sub
+
+    ''' <summary>Moves the focus to the control, as a click on it does.</summary>
+    Public Sub FocusOn(target As Control)
+        target.Focus()
+        Application.DoEvents()
     End Sub
 
     Public Sub DoubleClickCell(grid As DataGridView, column As Integer, row As Integer)

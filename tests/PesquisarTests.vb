@@ -109,13 +109,18 @@ Public Class PesquisarTests
     <Fact>
     Public Sub ClickingARowTogglesItsTickAndTheCounterFollows()
         Carrega()
-        Clica("Fecho do ano")
-        Clica("Inventário", "dgtEscolhido")
-        Assert.Equal({"True", "False", "True", "False"}, Column(grid, "dgtEscolhido"))
-        Assert.Equal("Recursos selecionados: 2", contador.Text)
-
-        Clica("Fecho do ano", "dgtEscolhido")
+        For vez = 1 To 3
+            ClickCell(grid, grid.Columns("dgtEscolhido").Index, 0)
+        Next
+        FocusOn(Part(Of Button)(control, "btImprimir"))
+        Assert.Equal({"True", "False", "False", "False"}, Column(grid, "dgtEscolhido"))
         Assert.Equal("Recursos selecionados: 1", contador.Text)
+
+        Clica("Inventário", "dgtEscolhido")
+        Clica("Folha de ponto")
+        Clica("Fecho do ano")
+        Assert.Equal({"False", "False", "True", "True"}, Column(grid, "dgtEscolhido"))
+        Assert.Equal("Recursos selecionados: 2", contador.Text)
 
         Dim todos = Part(Of CheckBox)(control, "chbTodos")
         todos.Checked = True
@@ -130,18 +135,21 @@ Public Class PesquisarTests
     Public Sub DownloadsOneTickedFileAsItselfAndSeveralAsAZipWithoutMissingFiles()
         Carrega()
         Dim descarregar = Part(Of Button)(control, "btImprimir")
-        Clica("Fecho do ano")
+        ' After a load the current cell is the tick box of the first manual read, Emissão de faturas.
+        Clica("Emissão de faturas", "dgtEscolhido")
+        FocusOn(descarregar)
         descarregar.PerformClick()
-        Assert.Equal({"b.txt"}, Directory.GetFiles(host.Downloads).Select(AddressOf Path.GetFileName))
-        Assert.Equal("manual B", File.ReadAllText(Path.Combine(host.Downloads, "b.txt")))
+        Assert.Equal({"a.txt"}, Directory.GetFiles(host.Downloads).Select(AddressOf Path.GetFileName))
+        Assert.Equal("manual A", File.ReadAllText(Path.Combine(host.Downloads, "a.txt")))
 
-        Clica("Folha de ponto")
+        Clica("Fecho do ano")
         Clica("Inventário")
+        FocusOn(descarregar)
         descarregar.PerformClick()
         Using zip As New ZipFile(Path.Combine(host.Downloads, "Manuais.zip"))
             Dim conteudos = zip.Cast(Of ZipEntry).ToDictionary(Function(e) e.Name, Function(e) New StreamReader(zip.GetInputStream(e)).ReadToEnd())
-            Assert.Equal({"sub/b.txt", "c.txt"}, conteudos.Keys)
-            Assert.Equal({"manual B", "manual C"}, conteudos.Values)
+            Assert.Equal({"sub/b.txt", "a.txt"}, conteudos.Keys)
+            Assert.Equal({"manual B", "manual A"}, conteudos.Values)
         End Using
     End Sub
 
