@@ -110,7 +110,7 @@ Public Class PesquisarTests
     Public Sub ClickingARowTogglesItsTickAndTheCounterFollows()
         Carrega()
         For vez = 1 To 3
-            ClickCell(grid, grid.Columns("dgtEscolhido").Index, 0)
+            Clica("Fecho do ano", "dgtEscolhido")
         Next
         FocusOn(Part(Of Button)(control, "btImprimir"))
         Assert.Equal({"True", "False", "False", "False"}, Column(grid, "dgtEscolhido"))
