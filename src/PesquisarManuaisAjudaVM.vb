@@ -70,6 +70,9 @@ Public Class PesquisarManuaisAjudaVM
                         ' The parser has already moved past the bad line, so reading resumes on
                         ' the next one.
                         Continue Do
+                    Catch ex As IndexOutOfRangeException
+                        ' A line with fewer than nine fields is skipped too.
+                        Continue Do
                     End Try
 
                 Loop

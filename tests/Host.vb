@@ -17,7 +17,7 @@ Public Class Host
     Public ReadOnly Downloads As String = Path.Combine(Folder, "downloads")
     Private ReadOnly windows As New List(Of Form)
 
-    ''' <summary>M5 is malformed, M3's date can't be read and M4's file is missing.</summary>
+    ''' <summary>M5 is malformed, M6 is short, M3's date can't be read and M4's file is missing.</summary>
     Public Sub New(Optional storage As Boolean = True)
         Directory.CreateDirectory(Path.Combine(Manuais, "sub"))
         File.WriteAllText(Csv, String.Join(vbLf,
@@ -26,7 +26,8 @@ Public Class Host
             "M5,""x""y,Stocks,Linha inválida,Manual,Técnicos,stock,2024-01-01,stocks",
             "M2,sub/b.txt,Contabilidade,Fecho do ano,Manual,Supervisores,""fecho,IRC"",2024-11-30,contabilidade",
             "M3,c.txt,Vencimentos,Folha de ponto,Guia,Colaboradores,""folha de ponto,férias"",sem data,2",
-            "M4,d.txt,Stocks,Inventário,Manual,Técnicos,inventário,2023-12-01,stocks"))
+            "M4,d.txt,Stocks,Inventário,Manual,Técnicos,inventário,2023-12-01,stocks",
+            "M6,e.txt,Stocks"))
         File.WriteAllText(Path.Combine(Manuais, "a.txt"), "manual A")
         File.WriteAllText(Path.Combine(Manuais, "sub", "b.txt"), "manual B")
         File.WriteAllText(Path.Combine(Manuais, "c.txt"), "manual C")
