@@ -31,6 +31,7 @@ Public Class ModelTests
         Assert.Equal(New Date(2024, 6, 20), m1.DataPublicacao.Value)
         Assert.Equal({AppItem.Faturacao, AppItem.Contabilidade}, m1.Aplicacoes.ToArray())
         Assert.Null(manuais.Single(Function(m) m.Codigo = "M3").DataPublicacao)
+        Assert.Equal(4, manuais.Union(New PesquisarManuaisAjudaVM(host.Csv).DaListaManuais()).Count())
         Assert.Empty(New PesquisarManuaisAjudaVM(host.Csv & ".missing").DaListaManuais())
     End Sub
 

@@ -68,7 +68,7 @@ Public Class Keywords
         'obtém a lista de Keywords, com trim(), e não string vazias
         _keywords.AddRange(TrimKeywords(words))
         'converte para lista AsParallel, para obter automaticamente as keywords distintas
-        _keywords = _keywords.AsParallel.Distinct.ToList
+        _keywords = _keywords.AsParallel.AsOrdered.Distinct.ToList
     End Sub
     ''' <summary>
     ''' Remove uma Keywords da lista
@@ -196,7 +196,8 @@ Public Class Keywords
     End Function
 
     Public Overloads Overrides Function GetHashCode() As Integer
-        Return _keywords.GetHashCode()
+        ' Built from the items in order, as Equals compares them.
+        Return ToString().GetHashCode()
     End Function
 
 End Class

@@ -288,7 +288,7 @@ Public Class Manual
                 PublicoAlvo.GetHashCode Xor _
                 Keywords.GetHashCode Xor _
                 DataPublicacao.GetHashCode Xor _
-                Aplicacoes.GetHashCode Xor _
+                String.Join(",", Aplicacoes).GetHashCode Xor _
                 CustomKeywords.GetHashCode
     End Function
 
