@@ -58,7 +58,6 @@ Namespace Gizmox.WebGUI.Forms
 
     Public Enum DataGridViewSelectionMode
         FullRowSelect = 1
-        FullColumnSelect = 2
     End Enum
 
     Public Enum ScrollBars

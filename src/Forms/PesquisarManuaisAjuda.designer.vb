@@ -114,7 +114,7 @@ Partial Class PesquisarManuaisAjuda
         Me.DGManuais.RowsDefaultCellStyle = DataGridViewCellStyle2
         Me.DGManuais.RowTemplate.DefaultCellStyle.FormatProvider = New System.Globalization.CultureInfo("pt-PT")
         Me.DGManuais.ScrollBars = Gizmox.WebGUI.Forms.ScrollBars.Vertical
-        Me.DGManuais.SelectionMode = Gizmox.WebGUI.Forms.DataGridViewSelectionMode.FullColumnSelect
+        Me.DGManuais.SelectionMode = Gizmox.WebGUI.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.DGManuais.Size = New System.Drawing.Size(900, 327)
         Me.DGManuais.TabIndex = 0
         '
