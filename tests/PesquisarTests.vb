@@ -93,6 +93,9 @@ Public Class PesquisarTests
 
     <Fact>
     Public Sub AShortFilterKeepsTheListAndClearingBringsBackAllAndTheHint()
+        filtro.Text = "irc"
+        FocusOn(filtro)
+        Assert.Equal("irc", filtro.Text)
         Carrega()
         Type(filtro, "irc", enter:=True)
         Type(filtro, " x ", enter:=True)

@@ -6,7 +6,7 @@ Namespace CustomControls
         Inherits TextBox
 
         Private oldColor As Drawing.Color
-        Private showWaterMark As Boolean = True
+        Private showWaterMark As Boolean = False
 
         Private _Message As String
 
