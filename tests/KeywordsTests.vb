@@ -77,6 +77,7 @@ Public Class KeywordsTests
         Dim erro = Part(Of Label)(control, "lblErr")
         Assert.True(erro.Visible)
         Assert.Equal("Estas palavras-chave já existiam: irc", erro.Text)
+        Part(Of Button)(control, "btLimpaFiltros").PerformClick()
         Assert.Equal("auditoria", Column(Grid(control), "dgtCustomKeywords")(0))
         Assert.True(control.Gravar())
         Assert.True(gravou)

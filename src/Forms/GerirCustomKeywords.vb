@@ -136,7 +136,6 @@ Partial Public Class GerirCustomKeywords
             End With
         Next
         Me.DGManuais.Sort(Me.dgtAreaTopico, System.ComponentModel.ListSortDirection.Ascending)
-        Me.dToUpdate.Clear()
         _refreshing = False
     End Sub
 
