@@ -92,10 +92,16 @@ Public Class KeywordsTests
 
     <Fact>
     Public Sub SearchingTheGridByWordsAndPhrases()
-        Dim control = Gerir()
+        Dim control = host.Show(New GerirCustomKeywords())
         Dim filtro = Part(Of TextBox)(control, "txtFiltro")
+        Type(filtro, "x")
+        control.PopulateForm(host.Csv)
+        Assert.Equal(4, Grid(control).RowCount)
+
         Type(filtro, """nota de credito"" inventario", enter:=True)
         Assert.Equal({"Emissão de faturas", "Inventário"}, Column(Grid(control), "dgtManual"))
+        Type(filtro, """irc"" ""irc""", enter:=True)
+        Assert.Equal({"Fecho do ano"}, Column(Grid(control), "dgtManual"))
 
         Part(Of Button)(control, "btLimpaFiltros").PerformClick()
         Assert.Equal(4, Grid(control).RowCount)

@@ -56,6 +56,9 @@ Public Class PesquisarTests
 
     <Fact>
     Public Sub AnInitialTextThatFindsOneManualTicksIt()
+        Carrega(texto:="x")
+        Assert.Equal(4, grid.RowCount)
+
         Carrega(texto:="irc")
         Assert.Equal({"Fecho do ano"}, Column(grid, "dgtManual"))
         Assert.Equal({"True"}, Column(grid, "dgtEscolhido"))
@@ -82,6 +85,9 @@ Public Class PesquisarTests
         Carrega()
         Type(filtro, """folha de ponto"" IRC", enter:=True)
         Assert.Equal({"Fecho do ano", "Folha de ponto"}, Column(grid, "dgtManual"))
+
+        Type(filtro, """irc"" ""irc""", enter:=True)
+        Assert.Equal({"Fecho do ano"}, Column(grid, "dgtManual"))
 
         Type(filtro, """ponto folha""", enter:=True)
         Assert.Equal(0, grid.RowCount)

@@ -62,6 +62,8 @@ Partial Public Class GerirCustomKeywords
         If Not needRefresh Then Exit Sub
         _canSave = Manuais.CustomKeyword.CanSave()
         VM = New PesquisarManuaisAjudaVM(CaminhoFicheiroCSV)
+        ' A filter too short to search keeps this list: all the new VM's manuals.
+        lManuais = VM.DaListaManuais()
         Filtro()
 
         needRefresh = False
@@ -89,7 +91,8 @@ Partial Public Class GerirCustomKeywords
 
         Dim listaKeywords As New List(Of String)
         ' The watermark text must not count as a filter. A filter of one non-blank character
-        ' matches neither branch, so the current list is reloaded unchanged.
+        ' matches neither branch, so the current list (after PopulateForm, all the manuals) is
+        ' reloaded unchanged.
         If Not Me.txtFiltro.IsShowingWaterMark AndAlso Me.txtFiltro.Text.Trim.Length >= 2 Then
             Dim TextoFiltro As String = Me.txtFiltro.Text
             ' Quoted phrases are taken out first and kept whole. Example: `"ano letivo" notas` has
@@ -100,9 +103,8 @@ Partial Public Class GerirCustomKeywords
                 FirstIndex = TextoFiltro.IndexOf(""""c, 0)
                 LastIndex = TextoFiltro.IndexOf(""""c, FirstIndex + 1)
                 PormenorFormulario = TextoFiltro.Substring(FirstIndex, LastIndex - FirstIndex + 1)
-                ' Replace removes every copy of the quoted phrase, so a repeated phrase is added
-                ' only once.
-                TextoFiltro = TextoFiltro.Replace(PormenorFormulario, "")
+                ' Only this copy is removed, so each pass finds the next quoted phrase.
+                TextoFiltro = TextoFiltro.Remove(FirstIndex, PormenorFormulario.Length)
                 listaKeywords.Add(PormenorFormulario.Replace("""", ""))
             Next
             listaKeywords.AddRange(TextoFiltro.Split({" "}, StringSplitOptions.RemoveEmptyEntries).ToList)

@@ -134,6 +134,8 @@ Public Class PesquisarManuaisAjuda
             ' -- Aplicam-se as restrições de público alvo
             Me.VM = New PesquisarManuaisAjudaVM(CaminhoFicheiroCSV, AplicacoesOrigem, RestricoesPublicoAlvo)
         End If
+        ' A filter too short to search keeps this list: all the new VM's manuals.
+        Me.lManuais = Me.VM.DaListaManuais()
         ' Runs only after rootPath and VM are assigned, since the search and later downloads
         ' depend on both.
         Filtro()
@@ -187,8 +189,8 @@ Public Class PesquisarManuaisAjuda
         Dim ix1, ix2, nAspas As Integer
         Dim strExpr As String
         ' The watermark message must never be taken as search text. Trimmed text of 1 character
-        ' matches neither branch: lManuais keeps its previous list, and the grid is reloaded from
-        ' it with all ticks cleared.
+        ' matches neither branch: lManuais keeps its previous list (after PopulateForm, all the
+        ' manuals), and the grid is reloaded from it with all ticks cleared.
         If Not txtFiltro.IsShowingWaterMark AndAlso txtFiltro.Text.Trim().Length >= MIN_FILTER_SIZE Then
             Dim filtroPrincipal As String = txtFiltro.Text
             ' Cálculo do número de caracteres de aspas
@@ -203,9 +205,8 @@ Public Class PesquisarManuaisAjuda
                 ix1 = filtroPrincipal.IndexOf(Microsoft.VisualBasic.ChrW(&H22), 0)
                 ix2 = filtroPrincipal.IndexOf(Microsoft.VisualBasic.ChrW(&H22), ix1 + 1)
                 strExpr = filtroPrincipal.Substring(ix1, ix2 - ix1 + 1)
-                ' Replace removes every copy of the same quoted phrase, so a repeated phrase is
-                ' added only once.
-                filtroPrincipal = filtroPrincipal.Replace(strExpr, "")
+                ' Only this copy is removed, so each pass finds the next quoted phrase.
+                filtroPrincipal = filtroPrincipal.Remove(ix1, strExpr.Length)
                 filtroCampos.Add(strExpr.Replace("""", ""))
             Next
 
