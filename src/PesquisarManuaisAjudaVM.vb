@@ -18,12 +18,12 @@ Public Class PesquisarManuaisAjudaVM
             Dim id As String
             Dim nomeFicheiro As String
             Dim area As String
-            Dim autor As String
-            Dim versao As String
-            Dim aplicacoes As IEnumerable(Of String)
+            Dim nome As String
+            Dim tipo As String
+            Dim publicoAlvo As IEnumerable(Of String)
             Dim keywords As IEnumerable(Of String)
             Dim DataPublicao As Date?
-            Dim PublicoAlvo As IEnumerable(Of String)
+            Dim aplicacoes As IEnumerable(Of String)
             Dim allKeywords = Manuais.CustomKeyword.GetAllKeywords
             Dim dataLida As Date
 
@@ -48,22 +48,22 @@ Public Class PesquisarManuaisAjudaVM
                         id = campos(0)
                         nomeFicheiro = campos(1)
                         area = campos(2)
-                        autor = campos(3)
-                        versao = campos(4)
+                        nome = campos(3)
+                        tipo = campos(4)
                         ' Quoted fields may hold several values, e.g. "A,B" gives {"A","B"}. An
                         ' empty field gives {""}.
-                        aplicacoes = campos(5).Split(",")
+                        publicoAlvo = campos(5).Split(",")
                         keywords = campos(6).Split(",")
                         ' A date that cannot be parsed is stored as Nothing instead of failing the
                         ' row.
                         DataPublicao = If(Date.TryParse(campos(7), dataLida), dataLida, New Date?)
-                        PublicoAlvo = campos(8).Split(",")
+                        aplicacoes = campos(8).Split(",")
                         ' A code with no custom keywords gets an empty CustomKeyword's list
                         ' through DefaultIfEmpty. The query is unordered, so if several entries
                         ' share a code, which one is taken is not fixed.
                         Dim customKeywords As IEnumerable(Of String) = If(allKeywords Is Nothing, Nothing, allKeywords.AsParallel.Where(Function(ck As Manuais.CustomKeyword) ck.CodigoManual = id).DefaultIfEmpty(New Manuais.CustomKeyword).FirstOrDefault.CustomKeywords)
                         'criar manual
-                        manual = New Manuais.Manual(id, nomeFicheiro, area, autor, versao, aplicacoes, keywords, DataPublicao, PublicoAlvo, customKeywords)
+                        manual = New Manuais.Manual(id, nomeFicheiro, area, nome, tipo, publicoAlvo, keywords, DataPublicao, aplicacoes, customKeywords)
                         'adicionar manual
                         _listaManuais.Add(manual)
                     Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
