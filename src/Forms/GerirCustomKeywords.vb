@@ -86,26 +86,26 @@ Partial Public Class GerirCustomKeywords
     Private Sub Filtro()
         Me.Cursor = Cursors.WaitCursor
 
-        Dim PormenorFormulario As String
+        Dim strExpr As String
         Dim FirstIndex, LastIndex As Integer
 
         Dim listaKeywords As New List(Of String)
         ' The watermark text must not count as a filter. A filter of one non-blank character
         ' matches neither branch, so the current list (after PopulateForm, all the manuals) is
         ' reloaded unchanged.
-        If Not Me.txtFiltro.IsShowingWaterMark AndAlso Me.txtFiltro.Text.Trim.Length >= 2 Then
+        If Not Me.txtFiltro.IsShowingWaterMark AndAlso Me.txtFiltro.Text.Trim.Length >= PesquisarManuaisAjuda.MIN_FILTER_SIZE Then
             Dim TextoFiltro As String = Me.txtFiltro.Text
             ' Quoted phrases are taken out first and kept whole. Example: `"ano letivo" notas` has
             ' 2 quotes, so one pass yields "ano letivo" and leaves " notas" to be split on spaces.
             ' With an odd count, the last quote stays in the text and ends up inside a split word.
-            Dim Seen As Integer = TextoFiltro.Count(Function(x) x = """"c)
-            For i = 1 To Math.Floor(Seen / 2)
+            Dim nAspas As Integer = TextoFiltro.Count(Function(x) x = """"c)
+            For i = 1 To Math.Floor(nAspas / 2)
                 FirstIndex = TextoFiltro.IndexOf(""""c, 0)
                 LastIndex = TextoFiltro.IndexOf(""""c, FirstIndex + 1)
-                PormenorFormulario = TextoFiltro.Substring(FirstIndex, LastIndex - FirstIndex + 1)
+                strExpr = TextoFiltro.Substring(FirstIndex, LastIndex - FirstIndex + 1)
                 ' Only this copy is removed, so each pass finds the next quoted phrase.
-                TextoFiltro = TextoFiltro.Remove(FirstIndex, PormenorFormulario.Length)
-                listaKeywords.Add(PormenorFormulario.Replace("""", ""))
+                TextoFiltro = TextoFiltro.Remove(FirstIndex, strExpr.Length)
+                listaKeywords.Add(strExpr.Replace("""", ""))
             Next
             listaKeywords.AddRange(TextoFiltro.Split({" "}, StringSplitOptions.RemoveEmptyEntries).ToList)
 
