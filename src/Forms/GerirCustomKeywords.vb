@@ -191,7 +191,7 @@ Partial Public Class GerirCustomKeywords
         Return False
     End Function
 
-    Private Sub DGUtilizadores_CellClick(ByVal sender As Object, ByVal e As Gizmox.WebGUI.Forms.DataGridViewCellEventArgs) Handles DGManuais.CellClick
+    Private Sub DGManuais_CellClick(ByVal sender As Object, ByVal e As Gizmox.WebGUI.Forms.DataGridViewCellEventArgs) Handles DGManuais.CellClick
         ' Clicks on the header row (index below zero) are ignored.
         If e.RowIndex < 0 Then
         ElseIf e.RowIndex > Me.DGManuais.Rows.Count Then
@@ -202,7 +202,7 @@ Partial Public Class GerirCustomKeywords
         End If
     End Sub
 
-    Private Sub DGUtilizadores_CellDoubleClick(ByVal sender As Object, ByVal e As Gizmox.WebGUI.Forms.DataGridViewCellEventArgs) Handles DGManuais.CellDoubleClick
+    Private Sub DGManuais_CellDoubleClick(ByVal sender As Object, ByVal e As Gizmox.WebGUI.Forms.DataGridViewCellEventArgs) Handles DGManuais.CellDoubleClick
         If e.RowIndex < 0 Then
         ElseIf e.RowIndex > Me.DGManuais.Rows.Count Then
             Exit Sub
@@ -221,18 +221,18 @@ Partial Public Class GerirCustomKeywords
         If Not Me.DGManuais.Rows(e.RowIndex).Tag.GetType.Equals(GetType(Manual)) Then Return
 
         Dim manualLinha As Manual = Me.DGManuais.Rows(e.RowIndex).Tag
-        Dim totalNewCustomKeywords As IEnumerable(Of String)
+        Dim repeatedKeywords As IEnumerable(Of String)
         Dim newCustomKeywords As String
         If Not Me.DGManuais.Rows(e.RowIndex).Cells(Me.dgtCustomKeywords.Index).Value Is Nothing Then
             newCustomKeywords = Me.DGManuais.Rows(e.RowIndex).Cells(Me.dgtCustomKeywords.Index).Value.ToString
             manualLinha.CustomKeywords = New Keywords(newCustomKeywords.Split(","c).Distinct)
             ' This check ignores case. Example: a custom "Excel" next to a base keyword "excel" is
             ' reported and removed.
-            totalNewCustomKeywords = manualLinha.CustomKeywords.Items.Intersect(manualLinha.Keywords.Items, StringComparer.OrdinalIgnoreCase).AsEnumerable
-            If totalNewCustomKeywords IsNot Nothing AndAlso totalNewCustomKeywords.Count > 0 Then
-                lblErr.Text = String.Format("Estas palavras-chave já existiam: {0}", totalNewCustomKeywords.ToCsv)
+            repeatedKeywords = manualLinha.CustomKeywords.Items.Intersect(manualLinha.Keywords.Items, StringComparer.OrdinalIgnoreCase)
+            If repeatedKeywords IsNot Nothing AndAlso repeatedKeywords.Count > 0 Then
+                lblErr.Text = String.Format("Estas palavras-chave já existiam: {0}", repeatedKeywords.ToCsv)
                 lblErr.Visible = True
-                manualLinha.CustomKeywords.RemoveKeywords(totalNewCustomKeywords)
+                manualLinha.CustomKeywords.RemoveKeywords(repeatedKeywords)
             Else
                 lblErr.Text = ""
                 lblErr.Visible = False
@@ -297,20 +297,20 @@ Partial Public Class GerirCustomKeywords
     End Sub
 
     Private Function DaListaKeywords() As IEnumerable(Of String)
-        Dim custo As Keywords
-        custo = New Keywords
+        Dim customKeywords As Keywords
+        customKeywords = New Keywords
         Dim i As Integer
         For i = 0 To Me.DGManuais.Rows.Count - 1
-            custo.AddKeywords(Me.DGManuais.Rows(i).Cells(Me.dgtCustomKeywords.Index).Value.ToString.Split(","c))
+            customKeywords.AddKeywords(Me.DGManuais.Rows(i).Cells(Me.dgtCustomKeywords.Index).Value.ToString.Split(","c))
         Next
-        Return custo.Items
+        Return customKeywords.Items
     End Function
 
 #End Region
 
 #Region " Dispose Handlers "
 
-    Private Sub EditarCustomKeywords_Disposed(sender As Object, e As System.EventArgs) Handles MyBase.Disposed
+    Private Sub GerirCustomKeywords_Disposed(sender As Object, e As System.EventArgs) Handles MyBase.Disposed
         DisposeHandlers()
     End Sub
 
