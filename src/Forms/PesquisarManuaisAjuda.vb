@@ -194,7 +194,7 @@ Public Class PesquisarManuaisAjuda
         If Not txtFiltro.IsShowingWaterMark AndAlso txtFiltro.Text.Trim().Length >= MIN_FILTER_SIZE Then
             Dim filtroPrincipal As String = txtFiltro.Text
             ' Cálculo do número de caracteres de aspas
-            nAspas = filtroPrincipal.Count(Function(x) x = Microsoft.VisualBasic.ChrW(&H22))
+            nAspas = filtroPrincipal.Count(Function(x) x = """"c)
             ' Declared as Double because Math.Floor returns Double and is used as the loop bound.
             Dim i As Double
             ' Each pass removes the first remaining quoted phrase. For example, `"folha de ponto"
@@ -202,8 +202,8 @@ Public Class PesquisarManuaisAjuda
             ' ponto" is added without its quotes. With an odd number of quotes, Floor leaves the
             ' last one in the text, so it stays attached to a word.
             For i = 1 To Math.Floor(nAspas / 2)
-                ix1 = filtroPrincipal.IndexOf(Microsoft.VisualBasic.ChrW(&H22), 0)
-                ix2 = filtroPrincipal.IndexOf(Microsoft.VisualBasic.ChrW(&H22), ix1 + 1)
+                ix1 = filtroPrincipal.IndexOf(""""c, 0)
+                ix2 = filtroPrincipal.IndexOf(""""c, ix1 + 1)
                 strExpr = filtroPrincipal.Substring(ix1, ix2 - ix1 + 1)
                 ' Only this copy is removed, so each pass finds the next quoted phrase.
                 filtroPrincipal = filtroPrincipal.Remove(ix1, strExpr.Length)
