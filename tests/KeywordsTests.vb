@@ -132,6 +132,16 @@ Public Class KeywordsTests
         pedido.CustomKeywords = New Keywords("nova")
         control.ActualizaManual(pedido)
         Assert.Equal({"auditoria", "nova", "", ""}, Column(dg, "dgtCustomKeywords"))
+
+        ' A double click on the keywords cell opens no cell edit that outlives the editor's save.
+        DoubleClickCell(dg, dg.Columns("dgtCustomKeywords").Index, 2)
+        Assert.Equal("M4", pedido.Codigo)
+        pedido.CustomKeywords = New Keywords("contagem")
+        control.ActualizaManual(pedido)
+        FocusOn(Part(Of Button)(control, "btFiltrar"))
+        Assert.True(control.Gravar())
+        Assert.Equal("contagem", Column(dg, "dgtCustomKeywords")(2))
+        Assert.Equal({"contagem"}, Manual("M4").CustomKeywords.Items)
     End Sub
 
     <Fact>

@@ -207,6 +207,9 @@ Partial Public Class GerirCustomKeywords
         ElseIf e.RowIndex > Me.DGManuais.Rows.Count Then
             Exit Sub
         Else
+            ' The double click's second click opens a cell edit. It is dropped, so the editor's
+            ' save is not overwritten when that edit would end.
+            Me.DGManuais.CancelEdit()
             Me.EditaKeywords(Me.DGManuais.Rows(e.RowIndex))
         End If
     End Sub
